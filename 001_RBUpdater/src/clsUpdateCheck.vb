@@ -291,7 +291,7 @@ Public Class clsUpdateCheck
     End Function
 
     Private Shared Function IsInsideFolder(ByVal baseFolder As String, ByVal candidate As String) As Boolean
-        Dim fullBase As String = System.IO.Path.GetFullPath(baseFolder).TrimEnd("\"c) & "\"
+        Dim fullBase As String = System.IO.Path.GetFullPath(baseFolder.TrimEnd("\"c) & "\")
         Dim fullCandidate As String = System.IO.Path.GetFullPath(candidate)
         Return fullCandidate.StartsWith(fullBase, StringComparison.OrdinalIgnoreCase)
     End Function

@@ -136,10 +136,10 @@ Public Class Officex
                 ''' overloads differ only in argument count: four arguments pick this one, three
                 ''' pick the next.
                 ''' </summary>
-                Function Add(ByVal Item, ByVal Key As String, ByVal Before, ByVal After) As CommandBar
+                Function Add(ByVal Item As Object, ByVal Key As String, ByVal Before As Object, ByVal After As Object) As CommandBar
 
                 End Function
-                Function Add(ByVal Key As String, ByVal Before, ByVal After) As CommandBar
+                Function Add(ByVal Key As String, ByVal Before As Object, ByVal After As Object) As CommandBar
 
                 End Function
             End Class
@@ -320,7 +320,7 @@ Public Class Officex
             Class AppointmentItem
                 'Events::
                 Event Open(ByRef Cancel As Boolean)
-                Event BeforeDelete(ByVal Item, ByRef Cancel As Boolean)
+                Event BeforeDelete(ByVal Item As Object, ByRef Cancel As Boolean)
 
                 'Properties::
                 Property ReminderSet() As Boolean
