@@ -27,12 +27,7 @@ Module ContactSearch
         Next
     End Sub
 
-    Private Sub oApplication_AdvancedSearchComplete(ByVal SearchObject As Search) Handles oApplication.AdvancedSearchComplete
-        oResult = SearchObject
-        oDone.Set()
-    End Sub
-
-    Private Sub oApplication_AdvancedSearchStopped(ByVal SearchObject As Search) Handles oApplication.AdvancedSearchStopped
+    Private Sub oApplication_SearchEnded(ByVal SearchObject As Search) Handles oApplication.AdvancedSearchComplete, oApplication.AdvancedSearchStopped
         oResult = SearchObject
         oDone.Set()
     End Sub

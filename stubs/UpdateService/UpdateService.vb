@@ -77,9 +77,8 @@ Module UpdateService
     ''' Nothing.
     ''' </summary>
     Private Function ServedFile(ByVal strName As String) As String
-        For Each aEntry As String() In Catalog()
-            If aEntry(2) = strName AndAlso File.Exists(Path.Combine(strFolder, strName)) Then Return Path.Combine(strFolder, strName)
-        Next
+        Dim strFile As String = Path.Combine(strFolder, strName)
+        If Catalog().Any(Function(aEntry) aEntry(2) = strName) AndAlso File.Exists(strFile) Then Return strFile
         Return Nothing
     End Function
 
