@@ -42,6 +42,8 @@ Public Class UpdateCheckTests
         Serve("Aelter.dll", "0", strVersion2)
         Install("Gleich.dll", strVersion1)
         Serve("Gleich.dll", "0", strVersion1)
+        Install("Ohne.dll") ' no file version
+        Serve("Ohne.dll", "0", strVersion1)
         Install("Spaeter.txt")
         File.SetLastWriteTime(Serve("Spaeter.txt", "0"), Now.AddDays(1))
         Install("Frueher.txt")
@@ -51,7 +53,7 @@ Public Class UpdateCheckTests
         Serve("Reservations.exe", "0")
 
         Assert.True(New clsUpdateCheck().UpdatesAvailable(strCompanyName, "German", strVersion))
-        Assert.Equal({"Neu.txt", "Aelter.dll", "Spaeter.txt"}, Listed())
+        Assert.Equal({"Neu.txt", "Aelter.dll", "Ohne.dll", "Spaeter.txt"}, Listed())
         Assert.False(File.Exists(strMarker))
     End Sub
 
@@ -63,6 +65,10 @@ Public Class UpdateCheckTests
 
         Assert.True(New clsUpdateCheck().UpdatesAvailable(strCompanyName, "German", strVersion))
         Assert.Equal({"Wichtig.txt"}, Listed())
+
+        Serve("Dringend.txt", "2")
+        Assert.True(New clsUpdateCheck().UpdatesAvailable(strCompanyName, "German", strVersion))
+        Assert.Equal({"Dringend.txt"}, Listed())
     End Sub
 
     <Fact>

@@ -28,7 +28,7 @@ Public Class clsUpdateCheck
                         If strTmp.EndsWith("\") = False Then strTmp &= "\"
                         strTmp &= aUpdates(i)
                         strTmp = strTmp.Replace("\\", "\")
-                        If System.IO.File.Exists(strTmp) Then System.IO.File.Delete(strTmp)
+                        If IsInsideFolder(strInstallFilePath, strTmp) AndAlso System.IO.File.Exists(strTmp) Then System.IO.File.Delete(strTmp)
                     Catch
                     End Try
                     Continue For
@@ -76,7 +76,7 @@ Public Class clsUpdateCheck
                         Dim objFileVersionInfo As System.Diagnostics.FileVersionInfo
                         objFileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(strInstallFilePathAndName)
                         Dim vUpdateFile As System.Version
-                        vUpdateFile = New System.Version(objFileVersionInfo.FileVersion)
+                        vUpdateFile = New System.Version(objFileVersionInfo.FileMajorPart, objFileVersionInfo.FileMinorPart, objFileVersionInfo.FileBuildPart, objFileVersionInfo.FilePrivatePart)
                         Dim vUpdateFileServer As System.Version
                         vUpdateFileServer = New System.Version(tmpAvailableUpdates(1, i))
 
@@ -133,7 +133,6 @@ Public Class clsUpdateCheck
                 If AvailableUpdates(6, i) <> "0" Then
                     If AvailableUpdates(6, i) > highestLevel Then highestLevel = AvailableUpdates(6, i)
                     ImportantUpdateExists = True
-                    Exit For
                 End If
             Next
             If ImportantUpdateExists = False Then Exit Sub
@@ -189,7 +188,6 @@ Public Class clsUpdateCheck
             If System.IO.Directory.Exists(strTempFilePath) = False Then System.IO.Directory.CreateDirectory(strTempFilePath)
             strTempFilePath &= "\" & System.Guid.NewGuid.ToString & ".tmp"
             Dim fileData As Byte() = objUpdate.GetVersion(strCompanyName, FileName, strVersion, Message)
-            Dim bwUpdateFile As New System.IO.BinaryWriter(System.IO.File.Open(strTempFilePath, System.IO.FileMode.CreateNew, System.IO.FileAccess.Write))
             If Message <> "" Then
                 MsgBox("Update konnte nicht geladen werden. Fehler:" & vbCrLf & Message)
                 Exit Function
@@ -198,10 +196,11 @@ Public Class clsUpdateCheck
                 MsgBox("Folgendes Update konnte nicht geladen werden: " & (New System.IO.FileInfo(FileName)).Name)
                 Exit Function
             Else
-                For Each BytePart As Byte In fileData
-                    bwUpdateFile.Write(BytePart)
-                Next
-                bwUpdateFile.Close()
+                Using bwUpdateFile As New System.IO.BinaryWriter(System.IO.File.Open(strTempFilePath, System.IO.FileMode.CreateNew, System.IO.FileAccess.Write))
+                    For Each BytePart As Byte In fileData
+                        bwUpdateFile.Write(BytePart)
+                    Next
+                End Using
 
                 Dim strInstallFilePath As String = Application.StartupPath
                 strInstallFilePath = strInstallFilePath.Replace("\Reservations", "")
@@ -273,8 +272,8 @@ Public Class clsUpdateCheck
 
             Try
                 System.IO.File.Delete(strInstallFilePath & "\Updates\" & FileName)
-                If System.IO.Path.GetDirectoryName(strInstallFilePath & "\Backup\" & FileName) <> strInstallFilePath & "\Backup" Then
-                    System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(strInstallFilePath & "\Backup\" & FileName))
+                If System.IO.Path.GetDirectoryName(strInstallFilePath & "\Updates\" & FileName) <> strInstallFilePath & "\Updates" Then
+                    System.IO.Directory.Delete(System.IO.Path.GetDirectoryName(strInstallFilePath & "\Updates\" & FileName))
                 End If
             Catch
             End Try

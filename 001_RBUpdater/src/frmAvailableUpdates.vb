@@ -49,7 +49,7 @@ Public Class frmAvailableUpdates
             tsslInfo.Visible = True
             tspbInstall.Visible = True
 
-            tspbInstall.ProgressBar.Style = Windows.Forms.ProgressBarStyle.Marquee
+            tspbInstall.ProgressBar.Style = Windows.Forms.ProgressBarStyle.Blocks
             tspbInstall.ProgressBar.Value = i
             tspbInstall.ProgressBar.Update()
             tspbInstall.ProgressBar.Invalidate()
@@ -81,6 +81,7 @@ Public Class frmAvailableUpdates
                 Do While frmCloseOutlookReturn = 0
                     Dim frm As New frmCloseOutlook
                     frm.ShowDialog()
+                    frm.Dispose()
 
                     If frmCloseOutlookReturn = 0 Then
                         ' Gives the user time to close the host before it is checked again. The
