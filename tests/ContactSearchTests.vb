@@ -10,6 +10,10 @@ Public Class ContactSearchTests
     Private ReadOnly strDatabase As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".db")
     Private WithEvents oApplication As New Application()
     Private ReadOnly oCompleted As New List(Of Search)
+    ''' <summary>
+    ''' A search that takes about a second before its first row.
+    ''' </summary>
+    Private Const strSlow As String = "WITH RECURSIVE n(x) AS (SELECT 1 UNION ALL SELECT x + 1 FROM n WHERE x < 3000000) SELECT Contacts.* FROM Contacts, (SELECT COUNT(*) FROM n)"
 
     Public Sub New()
         RunSql(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "contacts.sql")))
@@ -48,7 +52,6 @@ Public Class ContactSearchTests
 
     <Fact>
     Public Sub SearchWithALowerNumberThanTheRunningOneComesBackAtOnce()
-        Dim strSlow As String = "WITH RECURSIVE n(x) AS (SELECT 1 UNION ALL SELECT x + 1 FROM n WHERE x < 3000000) SELECT Contacts.* FROM Contacts, (SELECT COUNT(*) FROM n)"
         oApplication.AdvancedSearch(Filter:=strSlow, Tag:="Name|5")
 
         Dim oStale As Search = oApplication.AdvancedSearch(Filter:="SELECT * FROM Contacts", Tag:="Name|3")
@@ -56,6 +59,17 @@ Public Class ContactSearchTests
         Assert.Null(oStale.Results)
 
         Assert.Equal("Name|5", WaitForSearch().Tag)
+    End Sub
+
+    <Fact>
+    Public Sub SearchWithAHigherNumberCancelsTheRunningOne()
+        oApplication.AdvancedSearch(Filter:=strSlow, Tag:="Name|5")
+        oApplication.AdvancedSearch(Filter:="SELECT * FROM Contacts", Tag:="Name|6")
+
+        Assert.Null(WaitForSearch())
+        Dim oSearch As Search = WaitForSearch()
+        Assert.Equal("Name|6", oSearch.Tag)
+        Assert.Equal(4, oSearch.Results.Count)
     End Sub
 
     <Fact>
@@ -72,6 +86,7 @@ Public Class ContactSearchTests
     <Fact>
     Public Sub GetContactDBGivesNothingForAMissingDatabaseOrWrongSql()
         Assert.Null(oApplication.GetContactDB(New Search With {.Filter = "SELECT * FROM Kontakte", .Tag = "Name|1"}))
+        Assert.Null(oApplication.GetContactDB(New Search With {.Filter = "SELECT LastName FROM Contacts", .Tag = "Name|1"}))
 
         oApplication.DummyConnectionString = "Data Source=" & strDatabase & ".fehlt"
         Assert.Null(oApplication.GetContactDB(New Search With {.Filter = "SELECT * FROM Contacts", .Tag = "Name|1"}))

@@ -162,7 +162,7 @@ Back:
         End Function
 
         ''' <summary>
-        ''' Raised with Nothing for a cancelled count lookup.
+        ''' Raised with Nothing for a cancelled search.
         ''' </summary>
         Event AdvancedSearchComplete(ByVal SearchObject As Search)
 
@@ -173,8 +173,8 @@ Back:
 
         ''' <summary>
         ''' Search.Filter is run as the command text. A connection passed in is used as is and must
-        ''' already be open; it is never closed here. Returns Search, or Nothing when retries run
-        ''' out.
+        ''' already be open; it is never closed here. Returns Search, or Nothing when the query fails
+        ''' or retries run out.
         ''' </summary>
         Public Function GetContactDB(ByVal Search As Search, Optional ByVal ConnectionObject As OleDb.OleDbConnection = Nothing) As Search
 
@@ -327,10 +327,10 @@ Retry:
                 Return Nothing
 
             Catch ex As Exception
-                ' Any other error is not retried. Whatever rows were read so far are returned,
-                ' possibly an empty collection.
+                ' Any other error is not retried. Whatever rows were read so far stay in Results,
+                ' and Nothing tells the failure.
                 Search.Results = oCollection
-                Return Search
+                Return Nothing
             Finally
                 Try
                     ' Also runs when jumping to Retry, but by then the own connection has already
@@ -355,7 +355,7 @@ Retry:
             If e.Cancelled = True Then
                 RaiseEvent AdvancedSearchComplete(Nothing)
             ElseIf e.Error IsNot Nothing Then
-                RaiseEvent AdvancedSearchStopped(e.Result)
+                RaiseEvent AdvancedSearchStopped(Nothing)
             Else
 
                 'SUCCSESS
@@ -389,18 +389,19 @@ Retry:
             Dim BW As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
             Dim oSearchObject As Search = CType(e.Argument, Search)
             e.Result = GetContactDB(oSearchObject)
-            ' e.Cancel is never set here, so a cancelled search still completes through the
-            ' success branch with its partial results.
+            ' As on oBGW, a search cancelled by a newer one raises AdvancedSearchComplete with Nothing
+            ' and its partial results are dropped.
             If BW.CancellationPending = True Then
+                e.Cancel = True
             End If
         End Sub
 
         Private Sub oBGW2_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles oBGW2.RunWorkerCompleted
 
             If e.Cancelled = True Then
-                RaiseEvent AdvancedSearchComplete(e.Result)
+                RaiseEvent AdvancedSearchComplete(Nothing)
             ElseIf e.Error IsNot Nothing Then
-                RaiseEvent AdvancedSearchStopped(e.Result)
+                RaiseEvent AdvancedSearchStopped(Nothing)
             Else
 
                 'SUCCSESS
