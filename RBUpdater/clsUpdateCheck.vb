@@ -127,7 +127,7 @@ Public Class clsUpdateCheck
         Dim ImportantUpdateExists As Boolean
         Dim i As Integer
         Dim highestLevel As String = ""
-        Dim tmpAuU(7, 0) As String
+        Dim tmpImportantUpdate(7, 0) As String
         Try
             For i = 0 To AvailableUpdates.GetUpperBound(1)
                 If AvailableUpdates(6, i) <> "0" Then
@@ -139,15 +139,15 @@ Public Class clsUpdateCheck
 
             For i = 0 To AvailableUpdates.GetUpperBound(1)
                 If AvailableUpdates(6, i) = highestLevel Then
-                    tmpAuU(0, 0) = AvailableUpdates(0, i)
-                    tmpAuU(1, 0) = AvailableUpdates(1, i)
-                    tmpAuU(2, 0) = AvailableUpdates(2, i)
-                    tmpAuU(3, 0) = AvailableUpdates(3, i)
-                    tmpAuU(4, 0) = AvailableUpdates(4, i)
-                    tmpAuU(5, 0) = AvailableUpdates(5, i)
-                    tmpAuU(6, 0) = AvailableUpdates(6, i)
-                    tmpAuU(7, 0) = AvailableUpdates(7, i)
-                    AvailableUpdates = tmpAuU
+                    tmpImportantUpdate(0, 0) = AvailableUpdates(0, i)
+                    tmpImportantUpdate(1, 0) = AvailableUpdates(1, i)
+                    tmpImportantUpdate(2, 0) = AvailableUpdates(2, i)
+                    tmpImportantUpdate(3, 0) = AvailableUpdates(3, i)
+                    tmpImportantUpdate(4, 0) = AvailableUpdates(4, i)
+                    tmpImportantUpdate(5, 0) = AvailableUpdates(5, i)
+                    tmpImportantUpdate(6, 0) = AvailableUpdates(6, i)
+                    tmpImportantUpdate(7, 0) = AvailableUpdates(7, i)
+                    AvailableUpdates = tmpImportantUpdate
                 End If
             Next
         Catch

@@ -12,7 +12,7 @@ Public Class frmAvailableUpdates
         Dim MaxCount As Integer
 
         Dim j As Integer
-        Dim strTempfilename As String
+        Dim strTargetPath As String
         Dim strDestination As String
         Dim strSource As String
         Dim strBase As String
@@ -41,7 +41,7 @@ Public Class frmAvailableUpdates
 
             ' Sets one step per download and one per install. For example, 3 updates give an upper
             ' bound of 2, so Maximum = 2*2 + 2 = 6.
-            MaxCount = (CType(AvailableUpdates.GetUpperBound(1), Integer) * 2)
+            MaxCount = AvailableUpdates.GetUpperBound(1) * 2
             tspbInstall.ProgressBar.Maximum = MaxCount + 2
 
             i = 0
@@ -61,7 +61,7 @@ Public Class frmAvailableUpdates
             For j = 0 To AvailableUpdates.GetUpperBound(1)
 
                 'Download
-                If objCheck.GetUpdate((AvailableUpdates(7, j))) = False Then Exit Sub
+                If objCheck.GetUpdate(AvailableUpdates(7, j)) = False Then Exit Sub
                 i += 1
                 ' Setting Value outside 0..Maximum throws. Such errors are ignored so the progress
                 ' display never stops the update.
@@ -111,18 +111,18 @@ Public Class frmAvailableUpdates
             'Installation
             For j = 0 To AvailableUpdates.GetUpperBound(1)
                 'Build target path
-                strTempfilename = System.Windows.Forms.Application.StartupPath
+                strTargetPath = System.Windows.Forms.Application.StartupPath
                 ' Removes either folder name so the path can be rebuilt for the current edition.
                 ' For example, "C:\Prog\Reservationbook" becomes "C:\Prog", then
                 ' "C:\Prog\Reservationbook\".
-                strTempfilename = strTempfilename.Replace("\Reservations", "")
-                strTempfilename = strTempfilename.Replace("\Reservationbook", "")
+                strTargetPath = strTargetPath.Replace("\Reservations", "")
+                strTargetPath = strTargetPath.Replace("\Reservationbook", "")
                 If Standalone = True Then
-                    strTempfilename &= "\Reservations\"
+                    strTargetPath &= "\Reservations\"
                 Else
-                    strTempfilename &= "\Reservationbook\"
+                    strTargetPath &= "\Reservationbook\"
                 End If
-                strBase = System.IO.Path.GetFullPath(strTempfilename)
+                strBase = System.IO.Path.GetFullPath(strTargetPath)
                 i += 1
                 Try
                     tspbInstall.ProgressBar.Value = i
@@ -133,15 +133,15 @@ Public Class frmAvailableUpdates
                 ' "Root" is replaced by the install folder, which already ends in a backslash.
                 ' "Root\Data" becomes "...Reservationbook\\Data", and the next steps collapse the
                 ' double backslash.
-                strDestination = (AvailableUpdates(4, j).Replace("Root", strTempfilename))
+                strDestination = AvailableUpdates(4, j).Replace("Root", strTargetPath)
                 If strDestination.EndsWith("\") = False Then strDestination &= "\"
                 strDestination &= AvailableUpdates(0, j)
-                strTempfilename = strDestination.Replace("\\", "\")
+                strTargetPath = strDestination.Replace("\\", "\")
                 ' The resolved path must stay inside strBase. strBase ends in a backslash, so a
                 ' sibling folder such as "...\Reservationbook2" fails. Files installed before the
                 ' throw stay in place.
-                If System.IO.Path.GetFullPath(strTempfilename).StartsWith(strBase, StringComparison.OrdinalIgnoreCase) = False Then
-                    Throw New Exception("Ungültiger Zielpfad: " & strTempfilename)
+                If System.IO.Path.GetFullPath(strTargetPath).StartsWith(strBase, StringComparison.OrdinalIgnoreCase) = False Then
+                    Throw New Exception("Ungültiger Zielpfad: " & strTargetPath)
                 End If
 
                 strSource = AvailableUpdates(7, j)
@@ -149,7 +149,7 @@ Public Class frmAvailableUpdates
                     strSource = Mid(strSource, 2)
                 End If
 
-                objCheck.InstallUpdate(strSource, strTempfilename)
+                objCheck.InstallUpdate(strSource, strTargetPath)
             Next
 
             If Standalone = True Then
@@ -201,11 +201,8 @@ Public Class frmAvailableUpdates
         Dim procInfo As System.Diagnostics.Process
         Dim i As Integer
         Dim procHandle As IntPtr
-        Dim procCurrent As System.Diagnostics.Process
         Try
             processlist = System.Diagnostics.Process.GetProcessesByName(ProcessName)
-            procCurrent = System.Diagnostics.Process.GetCurrentProcess
-            procHandle = procCurrent.Handle
 
             For i = 0 To processlist.GetUpperBound(0)
                 procInfo = processlist(i)
@@ -231,9 +228,9 @@ Public Class frmAvailableUpdates
     ''' </summary>
     Private Sub frmAvailableUpdates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
-        Dim strHelp2 As String
+        Dim strVersionOrDate As String
 
-        Dim sngSize As Double
+        Dim dblSize As Double
         Dim strUnit As String
 
         Dim strList As String = ""
@@ -259,26 +256,26 @@ Public Class frmAvailableUpdates
                 strList &= "Datei: " & AvailableUpdates(5, i) & ", "
                 ' An empty or "0" version shows the date instead.
                 If AvailableUpdates(1, i) = "" Or AvailableUpdates(1, i) = "0" Then
-                    strHelp2 = "Datum: " & AvailableUpdates(3, i)
+                    strVersionOrDate = "Datum: " & AvailableUpdates(3, i)
                 Else
-                    strHelp2 = "Version: " & AvailableUpdates(1, i)
+                    strVersionOrDate = "Version: " & AvailableUpdates(1, i)
                 End If
-                strList &= strHelp2
+                strList &= strVersionOrDate
 
                 'Update size
-                sngSize = AvailableUpdates(2, i) / 1024
+                dblSize = AvailableUpdates(2, i) / 1024
                 ' The size is in KB. Under 1 KB it shows as 1, and above 1024 KB it shows in MB.
                 ' CInt rounds half to even, so 2.5 MB shows as "2MB".
-                If sngSize < 1 Then
-                    sngSize = 1
+                If dblSize < 1 Then
+                    dblSize = 1
                 End If
-                If sngSize > 1024 Then
+                If dblSize > 1024 Then
                     strUnit = "MB"
-                    sngSize = sngSize / 1024
+                    dblSize = dblSize / 1024
                 Else
                     strUnit = "KB"
                 End If
-                strList &= ", Größe: " & CInt(sngSize) & strUnit & vbNewLine
+                strList &= ", Größe: " & CInt(dblSize) & strUnit & vbNewLine
             Next
 
             txtUpdates.Text = "Folgende Updates sind zum Download verfügbar:" & vbNewLine & strList
