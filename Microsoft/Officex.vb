@@ -17,11 +17,7 @@ Public Class Officex
             ''' </summary>
             Public Event Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
             Dim mState As Integer
-            ''' <summary>
-            ''' Visual Basic names are case-insensitive, so mFACEID here and mFaceID in FaceID
-            ''' below are the same field. Renaming either spelling renames both.
-            ''' </summary>
-            Dim mFACEID As Integer
+            Dim mFaceID As Integer
             Dim mCaption As String
             Dim mStyle As Integer
             Public Property State() As Integer
@@ -623,9 +619,9 @@ Public Class Officex
                     End Get
                 End Property
                 ''' <summary>
-                ''' INdex is untyped, so both positions and names are accepted.
+                ''' Index is untyped, so both positions and names are accepted.
                 ''' </summary>
-                Default ReadOnly Property Item(ByVal INdex) As Object
+                Default ReadOnly Property Item(ByVal Index) As Object
                     Get
 
                     End Get

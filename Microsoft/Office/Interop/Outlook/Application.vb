@@ -114,10 +114,10 @@ Back:
                             ' Search tags carry a number after "|" (for example "Name|17"). If the
                             ' part is missing or not numeric, the exception is swallowed and the
                             ' search is never treated as stale.
-                            Dim lR As Double = Split(Tag, "|")(1)
+                            Dim SearchNumber As Double = Split(Tag, "|")(1)
                             ' A search numbered lower than the last started one is out of date. It
                             ' is returned without running, so its Results stay unset.
-                            If lR < LastAdvancedSearch Then
+                            If SearchNumber < LastAdvancedSearch Then
                                 Return oSearchObject
                             End If
                         Catch ex As Exception
@@ -134,8 +134,8 @@ Back:
                     ' on each pass whether a newer search has made this one stale.
                     If oBGW2.IsBusy = True Then
                         Try
-                            Dim lR As Double = Split(Tag, "|")(1)
-                            If lR < LastAdvancedSearch Then
+                            Dim SearchNumber As Double = Split(Tag, "|")(1)
+                            If SearchNumber < LastAdvancedSearch Then
                                 Return oSearchObject
                             End If
                         Catch ex As Exception
@@ -145,10 +145,10 @@ Back:
                     End If
 
                     Try
-                        Dim lR As Double = Split(Tag, "|")(1)
+                        Dim SearchNumber As Double = Split(Tag, "|")(1)
                         ' Recorded only when the search is about to start, so a dropped stale
                         ' search never raises the mark. Untagged searches leave it unchanged.
-                        LastAdvancedSearch = lR
+                        LastAdvancedSearch = SearchNumber
                     Catch ex As Exception
 
                     End Try
